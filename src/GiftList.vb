@@ -70,7 +70,7 @@ Public Class GiftList
     ''' Throws if index is outside 0 to GiftCount - 1, or if the entry is not a GiftItem.
     ''' </summary>
     <XmlIgnore()> _
-    Public ReadOnly Property Items(ByVal index As Integer) As GiftItem
+    Public ReadOnly Property Item(ByVal index As Integer) As GiftItem
         Get
             Return CType(GiftAry.Item(index), GiftItem)
         End Get
