@@ -30,6 +30,36 @@ Public Class AppSettings
     Public Players As PlayerClass
 
     ''' <summary>
+    ''' The values of a first start, with no settings file. XmlSerializer calls this too, so the
+    ''' values in a file still win.
+    ''' </summary>
+    Public Sub New()
+        RowCount = 4
+        ColumnCount = 5
+        gnFont = New Font("MS UI Gothic", 9)
+        gnfColor = Color.White
+        mbColor = Color.Navy
+        pbColor = Color.LightSkyBlue
+        pbColorMouseHover = Color.Gold
+        OneLineLength = 10
+        Effect = True
+        Wait = True
+        WaitIndex = 0
+        Sound = True
+        SoundStyle = 0
+        OpenSound = ""
+        RightSound = ""
+        InccorectSound = ""
+        WaitSound = ""
+        WaitTime = 3000
+        MainSize = New Size(669, 459)
+        MainLocation = New Point(100, 100)
+        OptionSize = New Size(842, 466)
+        ImageFolder = ""
+        Players = New PlayerClass
+    End Sub
+
+    ''' <summary>
     ''' gnFont must be set before saving, because the name, size and style getters read it directly.
     ''' </summary>
     <XmlIgnore()> Public Property GiftNameFont() As Font
