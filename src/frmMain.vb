@@ -658,7 +658,7 @@ Public Class frmMain
             'フォルダ内
             Dim path(0) As String   '画像フルパス
             Dim pathcnt As Integer = 0
-            Dim dirnam As String = My.Application.Info.DirectoryPath & "\WaitPicture"
+            Dim dirnam As String = IO.Path.Combine(My.Application.Info.DirectoryPath, "WaitPicture")
             ' The folder is created if missing so GetFiles does not throw.
             If IO.Directory.Exists(dirnam) = False Then
                 IO.Directory.CreateDirectory(dirnam)

@@ -644,6 +644,7 @@ Partial Class frmOption
         'clmImage
         '
         Me.clmImage.HeaderText = "画像"
+        Me.clmImage.DefaultCellStyle.NullValue = Nothing
         Me.clmImage.ImageLayout = System.Windows.Forms.DataGridViewImageCellLayout.Zoom
         Me.clmImage.Name = "clmImage"
         Me.clmImage.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
