@@ -192,7 +192,7 @@ Public Class frmMain
                         For cnt = 0 To panelmax
                             ' At most panelmax + 1 random draws are made. If none hits a free
                             ' panel, the string is not placed.
-                            rnum = rand.Next(PanelInfo.Length)
+                            rnum = rand.Next(Math.Min(ct, PanelInfo.Length))
                             'すでに別の景品が入れられていないか確認
                             If PanelInfo(rnum).GiftIndex = -1 Then
                                 Exit For
@@ -217,7 +217,7 @@ Public Class frmMain
                     Else
                         'パネル指定がない場合、ランダム配置
                         For cnt = 0 To panelmax
-                            rnum = rand.Next(PanelInfo.Length)
+                            rnum = rand.Next(Math.Min(ct, PanelInfo.Length))
                             'すでに別の景品が入れられていないか確認
                             If PanelInfo(rnum).GiftIndex = -1 Then
                                 Exit For
