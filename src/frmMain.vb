@@ -52,6 +52,8 @@ Public Class frmMain
     Private Const KeyDelayTime As Integer = 1000
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again when ShowInTaskbar recreates the window; the board is built once.
+        If PanelInit Then Exit Sub
         With My.Application.Info
             ' Version parts are shown in hexadecimal, so 1.10.0 becomes "1.A.0".
             Me.Text = .Title & "  v" & _
