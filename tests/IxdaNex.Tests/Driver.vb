@@ -59,6 +59,7 @@ Module Driver
     End Function
 
     Private Guard As Timer
+    Private ReadOnly Waiting As New List(Of Timer)
     Private ReadOnly Unanswered As New List(Of String)
 
     ''' <summary>
@@ -88,6 +89,10 @@ Module Driver
         Application.DoEvents()
         If Guard IsNot Nothing Then Guard.Dispose()
         Guard = Nothing
+        For Each t As Timer In Waiting
+            t.Dispose()
+        Next
+        Waiting.Clear()
         Dim texts As String = String.Join(" / ", Unanswered)
         Unanswered.Clear()
         If texts <> "" Then Throw New InvalidOperationException("A dialog was left unanswered: " & texts)
@@ -122,6 +127,7 @@ Module Driver
         Dim before As Form() = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToArray()
         Dim seen As Integer = 0
         Dim t As New Timer With {.Interval = 50}
+        Waiting.Add(t)
         AddHandler t.Tick, Sub()
                                Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(
                                    Function(f) f.Modal AndAlso f.Visible AndAlso Not before.Contains(f))
@@ -130,6 +136,7 @@ Module Driver
                                seen += 1
                                If seen < 5 Then Return
                                t.Stop()
+                               Waiting.Remove(t)
                                t.Dispose()
                                answer(dialog)
                            End Sub
