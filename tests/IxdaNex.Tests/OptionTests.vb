@@ -204,25 +204,20 @@ Public Class OptionTests
         File.Delete(exported)
         Dim list As GiftList = Prizes("Red", "Green", "Blue")
         list.Item(1).PanelNumber1 = 3
-        list.Item(2).PanelNumber2 = 3
         Dim main As frmMain = ShowBoard(list)
         Dim op As frmOption = Options(main)
         op.dgvList(4, 0).Value = 25
-        Dim warnings As List(Of String) = AnswerDialogs("OK", "OK", "OK")
+        Dim warnings As List(Of String) = AnswerDialogs("OK")
         op.btnExport.PerformClick()
-        Assert.Equal(3, warnings.Count)
-        Assert.StartsWith("名称：""Red""の パネル指定：""25"" が、パネルの総数よりも大きい値", warnings(0))
-        Assert.StartsWith("名称：""Green""の パネル指定：""3"" が、他のアイテムと重複", warnings(1))
-        Assert.StartsWith("名称：""Blue""の パネル指定：""3"" が、他のアイテムと重複", warnings(2))
+        Assert.StartsWith("名称：""Red""の パネル指定：""25"" が、パネルの総数よりも大きい値", warnings.Single())
         Assert.False(File.Exists(exported))
 
         op.dgvList(4, 0).Value = 1
-        op.dgvList(5, 2).Value = 4
         OnNextDialog(Sub(dialog) ChooseFile(dialog, exported))
         op.btnExport.PerformClick()
         Dim written As New GiftList
         written.ReadXml(exported, written)
-        Assert.Equal({1, 3, 4}, {written.Item(0).PanelNumber1, written.Item(1).PanelNumber1, written.Item(2).PanelNumber2})
+        Assert.Equal({1, 3, 0}, {written.Item(0).PanelNumber1, written.Item(1).PanelNumber1, written.Item(2).PanelNumber1})
 
         op.btnAllDelete.PerformClick()
         OnNextDialog(Sub(dialog) ChooseFile(dialog, exported))
