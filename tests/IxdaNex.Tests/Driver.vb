@@ -192,8 +192,8 @@ Module Driver
 
     ''' <summary>
     ''' A mono 16-bit 8 kHz WAV file in the program's sound folder, ms long: a square wave of a level of
-    ''' its own, so that the tap tells the sounds apart, ending in half a second of silence, which is
-    ''' the part that the tap holds back until the device closes.
+    ''' its own, so that the tap tells the sounds apart, then two seconds of silence, which covers what
+    ''' the tap holds back until the device closes.
     ''' </summary>
     Public Function Wave(name As String, ms As Integer) As String
         If Not Tones.Contains(name) Then Tones.Add(name)
@@ -201,13 +201,13 @@ Module Driver
         Dim folder As String = IO.Path.Combine(AppDir, "sound")
         IO.Directory.CreateDirectory(folder)
         Dim file As String = IO.Path.Combine(folder, name)
-        Dim samples As Integer = 8 * ms
+        Dim samples As Integer = 8 * ms + 16000
         Using w As New IO.BinaryWriter(IO.File.Create(file))
             w.Write("RIFF".ToCharArray()) : w.Write(36 + samples * 2) : w.Write("WAVEfmt ".ToCharArray())
             w.Write(16) : w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(8000) : w.Write(16000)
             w.Write(CShort(2)) : w.Write(CShort(16)) : w.Write("data".ToCharArray()) : w.Write(samples * 2)
             For i As Integer = 0 To samples - 1
-                w.Write(If(i >= samples - 4000, 0S, If(i Mod 2 = 0, level, -level)))
+                w.Write(If(i >= samples - 16000, 0S, If(i Mod 2 = 0, level, -level)))
             Next
         End Using
         Return file

@@ -45,14 +45,14 @@ Public Class SoundTests
 
     <Fact>
     Public Sub TheWaitLabelStretchesTheMinimumWaitToWholePlaysOfTheWaitSound()
-        Wave("wait.wav", 1200)
+        Wave("wait.wav", 400)
         Dim main As frmMain = ShowBoard(Prizes("Red"), Sub(s)
                                                             s.WaitSound = Path.Combine(AppDir, "sound", "wait.wav")
-                                                            s.WaitTime = 3000
+                                                            s.WaitTime = 6000
                                                             s.Sound = True
                                                         End Sub)
         main.cmnuMainOption.PerformClick()
-        Assert.Equal("待機時間：3600[ms]", main.frmOp.lblSoundTime.Text)
+        Assert.Equal("待機時間：7200[ms]", main.frmOp.lblSoundTime.Text)
     End Sub
 
     <Fact>
@@ -61,7 +61,7 @@ Public Class SoundTests
                                                             s.Sound = True
                                                             s.Wait = True
                                                             s.WaitIndex = 2
-                                                            s.WaitSound = Wave("wait.wav", 2000)
+                                                            s.WaitSound = Wave("wait.wav", 500)
                                                             s.WaitTime = 400
                                                         End Sub)
         Dim clock As New Diagnostics.Stopwatch
@@ -70,7 +70,7 @@ Public Class SoundTests
                                              Panel(main, 1).PerformClick()
                                              clock.Stop()
                                          End Sub))
-        Assert.InRange(clock.ElapsedMilliseconds, 1900, 3500)
+        Assert.InRange(clock.ElapsedMilliseconds, 2400, 4000)
         Assert.Equal("Red", Field(main, "GiftName"))
         Assert.True(main.pnlGift.Visible)
     End Sub
