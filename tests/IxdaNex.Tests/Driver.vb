@@ -66,7 +66,7 @@ Module Driver
     ''' Closes a dialog that nothing in the test answers once it has been open for a few seconds, so
     ''' the run goes on; CloseAll then fails the test with its text.
     ''' </summary>
-    Private Sub StartGuard()
+    Public Sub StartGuard()
         If Guard IsNot Nothing Then Return
         Dim lastSeen As Form() = {}
         Guard = New Timer With {.Interval = 4000}

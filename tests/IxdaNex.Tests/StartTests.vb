@@ -19,6 +19,7 @@ Public Class StartTests
                     whenShown(IxdaNex.My.MyProject.Forms.frmMain)
                 End Sub
         AddHandler Application.Idle, shown
+        StartGuard()
         app.Run(New String() {})
     End Sub
 
