@@ -27,7 +27,7 @@ static int parse(const char *command, char *verb, size_t verb_size, char *file, 
     const char *end;
     size_t n;
 
-    if (quote == NULL || (size_t)(quote - command) == 0)
+    if (quote == NULL || quote == command)
         return 0;
     n = (size_t)(quote - command);
     while (n > 0 && command[n - 1] == ' ')

@@ -11,7 +11,7 @@ Module Driver
     Public ReadOnly AppDir As String = IxdaNex.My.MyProject.Application.Info.DirectoryPath
 
     ''' <summary>Where the sound stand-in (stubs/asound.conf) writes what is played.</summary>
-    Public ReadOnly SoundTap As String = TapSounds(IO.Path.Combine(AppDir, "sound-tap.raw"))
+    Private ReadOnly SoundTap As String = TapSounds(IO.Path.Combine(AppDir, "sound-tap.raw"))
 
     Private Function TapSounds(file As String) As String
         Environment.SetEnvironmentVariable("IXDANEX_SOUND_TAP", file)
