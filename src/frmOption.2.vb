@@ -298,7 +298,7 @@ Partial Public Class frmOption
                         dgvList.Rows.Add(New Object() {Path.GetFileNameWithoutExtension(file),
                                                       Nothing,
                                                       file, Nothing,
-                                                      0, 0, "なし"})
+                                                      0, 0, 0, "なし"})
                         ' The placeholder row stays last, so the row just added sits at Count - 2.
                         dgvList(1, dgvList.Rows.Count - 2).Value = New Bitmap(file)
 

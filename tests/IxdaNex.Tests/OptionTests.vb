@@ -155,6 +155,8 @@ Public Class OptionTests
         Dim asked As List(Of String) = bulkAdd(files, "No")
         Assert.StartsWith("パネル数がリスト総数よりも少なくなります。", asked.Single())
         Assert.Equal({"Red", "Blue", "Yellow", "Orange"}, Column(g, 0))
+        Assert.Equal({"0", "0", "0"}, Column(g, 6).Skip(1))
+        Assert.Equal({"なし", "なし", "なし"}, Column(g, 7).Skip(1))
 
         bulkAdd("""Purple.png""", "Yes")
         Assert.Equal(5, Column(g, 0).Length)
