@@ -128,7 +128,7 @@ Partial Public Class frmOption
             dgvMember.Item(1, pastePoint).Value = row.Cells(1).Value
             dgvMember.Item(2, pastePoint).Value = row.Cells(2).Value
 
-            dgvMember.Rows(pastePoint).DefaultCellStyle = row.DefaultCellStyle
+            dgvMember.Rows(pastePoint).DefaultCellStyle = row.DefaultCellStyle.Clone()
 
             pastePoint += 1
         Next
@@ -150,7 +150,7 @@ Partial Public Class frmOption
             dgvMember.Item(0, pastePoint).Value = row.Cells(0).Value
             dgvMember.Item(1, pastePoint).Value = row.Cells(1).Value
             dgvMember.Item(2, pastePoint).Value = row.Cells(2).Value
-            dgvMember.Rows(pastePoint).DefaultCellStyle = row.DefaultCellStyle
+            dgvMember.Rows(pastePoint).DefaultCellStyle = row.DefaultCellStyle.Clone()
             pastePoint += 1
         Next
 
