@@ -603,6 +603,7 @@ Public Class frmMain
 
         pnlGift.Size = btn.Size
         pnlGift.Location = btn.Location
+        pnlGift.BringToFront()
         GiftName = ""
         GiftImage = Nothing
 

@@ -12,15 +12,20 @@ Public Class WaitTests
 
     ''' <summary>
     ''' Opens panel 1, pinned to the first gift, with waiting on, and returns what the suspense view showed before the prize:
-    ''' the centre colour of each picture and each text drawn.
+    ''' the centre colour of each picture, each text drawn, and the colour on the screen over the last panel.
     ''' </summary>
-    Private Function Suspense(list As GiftList, display As Integer) As HashSet(Of String)
+    Private Function Suspense(list As GiftList, display As Integer, Optional afterOptionsOk As Boolean = False) As HashSet(Of String)
         list.Item(0).PanelNumber1 = 1
         Dim main As frmMain = ShowBoard(list, Sub(s)
                                                   s.Wait = True
                                                   s.WaitIndex = display
                                                   s.WaitTime = 2000
                                               End Sub)
+        If afterOptionsOk Then
+            main.cmnuMainOption.PerformClick()
+            main.frmOp.btnOK.PerformClick()
+        End If
+        Dim last As Button = Panels(main).Last()
         Dim seen As New HashSet(Of String)
         Dim watch As New Timer With {.Interval = 50}
         AddHandler watch.Tick, Sub()
@@ -30,6 +35,10 @@ Public Class WaitTests
                                        seen.Add(shot.GetPixel(shot.Width \ 2, shot.Height \ 2).Name)
                                    End Using
                                    seen.Add("text " & CStr(Field(main, "GiftName")))
+                                   Using shot As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(shot)
+                                       g.CopyFromScreen(last.PointToScreen(New Point(last.Width \ 2, last.Height \ 2)), Point.Empty, shot.Size)
+                                       seen.Add("screen " & shot.GetPixel(0, 0).Name)
+                                   End Using
                                End Sub
         watch.Start()
         Panel(main, 1).PerformClick()
@@ -57,6 +66,12 @@ Public Class WaitTests
         Dim seen As HashSet(Of String) = Suspense(Prizes("Red"), 1)
         Assert.True(seen.Contains("ffff00ff") OrElse seen.Contains("ff00ffff"))
         Assert.DoesNotContain("ffff0000", seen)
+    End Sub
+
+    <Fact>
+    Public Sub TheFirstWaitAfterOptionsOkIsDrawnOverThePanels()
+        Dim seen As HashSet(Of String) = Suspense(Prizes("Red", "Lime"), 0, True)
+        Assert.Contains(seen, Function(s) s.StartsWith("screen ") AndAlso s <> "screen ff000080")
     End Sub
 
 End Class
