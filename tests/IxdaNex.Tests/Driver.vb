@@ -43,6 +43,9 @@ Module Driver
     ''' turns them on.
     ''' </summary>
     Public Function ShowBoard(list As GiftList, Optional setup As Action(Of AppSettings) = Nothing) As frmMain
+        ' Mono's file dialogs open the desktop folder when the one they remember is gone; a machine
+        ' without one would show an error box first.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", AppDir)
         AppSet = New AppSettings
         AppSet.Wait = False
         AppSet.Effect = False
