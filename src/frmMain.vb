@@ -192,9 +192,9 @@ Public Class frmMain
                     Else
                         'パネル指定がない場合、ランダム配置
                         For cnt = 0 To panelmax
-                            ' At most panelmax + 1 random draws are made. If none hits a free
-                            ' panel, the string is not placed.
-                            rnum = rand.Next(Math.Min(ct, PanelInfo.Length))
+                            ' The first try is random and the next ones step on through the
+                            ' playable panels, so a free one is found whenever there is one.
+                            rnum = If(cnt = 0, rand.Next(Math.Min(ct, PanelInfo.Length)), (rnum + 1) Mod Math.Min(ct, PanelInfo.Length))
                             'すでに別の景品が入れられていないか確認
                             If PanelInfo(rnum).GiftIndex = -1 Then
                                 Exit For
@@ -219,7 +219,7 @@ Public Class frmMain
                     Else
                         'パネル指定がない場合、ランダム配置
                         For cnt = 0 To panelmax
-                            rnum = rand.Next(Math.Min(ct, PanelInfo.Length))
+                            rnum = If(cnt = 0, rand.Next(Math.Min(ct, PanelInfo.Length)), (rnum + 1) Mod Math.Min(ct, PanelInfo.Length))
                             'すでに別の景品が入れられていないか確認
                             If PanelInfo(rnum).GiftIndex = -1 Then
                                 Exit For

@@ -182,6 +182,19 @@ Public Class BoardTests
             main.cmnuMainReset.PerformClick()
         Next
         Assert.Equal({"Red"}, Open(main, 5))
+
+        ' Every playable panel has a string waiting for it.
+        CloseAll()
+        list = Prizes("Red", "Green", "Blue", "Lime", "Cyan")
+        For Each item As GiftList.GiftItem In list.Items
+            item.DefaultString1 = item.Name & "1"
+            item.DefaultString2 = item.Name & "2"
+        Next
+        main = ShowBoard(list, Sub(s) s.RowCount = 2)
+        For round As Integer = 1 To 10
+            Assert.All(Panels(main), Sub(b) Assert.False(IsNumeric(b.Text)))
+            main.cmnuMainReset.PerformClick()
+        Next
     End Sub
 
     <Fact>
