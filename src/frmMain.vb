@@ -373,6 +373,11 @@ Public Class frmMain
         ' The index is read back from the name set in Panel_Init. "btnPanel" is 8 characters, so
         ' "btnPanel12" gives 12. Renaming the buttons breaks this and the key handler.
         Dim num As Integer = CInt(btn.Name.Substring(8)) '8文字目から
+        ' While two panels are open, only they and matched panels open until the pair is settled.
+        If OpenButton(1).Index >= 0 AndAlso OpenButton(0).Index <> num AndAlso OpenButton(1).Index <> num AndAlso Not PanelInfo(num).Hitted Then
+            PanelOpening = False
+            Exit Sub
+        End If
         Dim gf As GiftList = GiftListMain
 
         Dim PChit As Boolean
@@ -501,8 +506,8 @@ Public Class frmMain
         GiftName = giftitem.Name
 
         ' The face (text and image) is recorded before it is overwritten below, so a mismatch can
-        ' restore it. Matched panels are not recorded. Slot 0 fills first, and reopening the same
-        ' panel does not fill slot 1.
+        ' restore it. Matched panels are not recorded. Slot 0 fills first, and a panel shown again
+        ' keeps the face recorded when it was first opened.
         If PanelInfo(num).Hitted = False Then
             If OpenButton(0).Index = -1 Then
                 With OpenButton(0)
@@ -511,7 +516,7 @@ Public Class frmMain
                     .Text = btn.Text
                     .Image = btn.Image
                 End With
-            ElseIf OpenButton(0).Index <> num Then
+            ElseIf OpenButton(0).Index <> num AndAlso OpenButton(1).Index = -1 Then
                 With OpenButton(1)
                     .GiftIndex = idxGift
                     .Index = num

@@ -82,9 +82,12 @@ Public Class BoardTests
         Settle(main)
         Assert.False(main.pnlGift.Visible)
         Open(main, 3)
+        ' Hidden with Escape, the second panel is shown again to be settled; a third one stays shut.
+        Key(Panel(main, 3), Keys.Escape)
+        Open(main, 3, 4)
         Settle(main)
         Assert.Equal({"1", "2", "3", "4"}, Panels(main).Take(4).Select(Function(b) b.Text))
-        Assert.Null(Panel(main, 1).Image)
+        Assert.All({1, 3, 4}, Sub(n) Assert.Null(Panel(main, n).Image))
         Assert.Equal("Payer2", main.lblPlayer.Text)
 
         Open(main, 1, 2)
@@ -205,7 +208,12 @@ Public Class BoardTests
         list.Item(2).PanelNumber2 = 6
         Dim main As frmMain = ShowBoard(list)
 
-        Assert.Equal({"Red", "Red", "Blue", "Green", "Green", "Blue"}, Open(main, 1, 2, 5, 3, 4, 6))
+        Dim shown As New List(Of String)
+        For Each pair As Integer() In {({1, 2}), ({5, 3}), ({4, 6})}
+            shown.AddRange(Open(main, pair))
+            Settle(main)
+        Next
+        Assert.Equal({"Red", "Red", "Blue", "Green", "Green", "Blue"}, shown)
         Assert.Equal("Red", Open(main, 1).Single())
         Assert.Equal(6, GiftListMain.ShowedCount)
     End Sub
