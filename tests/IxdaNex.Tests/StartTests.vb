@@ -15,6 +15,7 @@ Public Class StartTests
         Dim app As New IxdaNex.My.MyApplication
         Dim shown As EventHandler = Nothing
         shown = Sub(sender, e)
+                    If Not Application.OpenForms.OfType(Of frmMain).Any() Then Return
                     RemoveHandler Application.Idle, shown
                     whenShown(IxdaNex.My.MyProject.Forms.frmMain)
                 End Sub
@@ -69,6 +70,15 @@ Public Class StartTests
         Assert.Equal(Color.Salmon.ToArgb, panelColour.ToArgb)
         Assert.Equal({"1", "2", "3", "4"}, faces)
         Assert.Equal("Green", GiftListMain.Item(1).Name)
+
+        ' A file that fails to load is told of and left as it was.
+        File.WriteAllText(SettingsFile, "<AppSettings><RowCount>2</Row")
+        File.WriteAllText(ListFile, "<GiftList><Items>")
+        Dim errors As List(Of String) = AnswerDialogs("OK", "OK")
+        Start(Sub(main) main.cmnuMainExit.PerformClick())
+        Assert.Equal(2, errors.Count)
+        Assert.Equal("<AppSettings><RowCount>2</Row", File.ReadAllText(SettingsFile))
+        Assert.Equal("<GiftList><Items>", File.ReadAllText(ListFile))
     End Sub
 
 End Class
