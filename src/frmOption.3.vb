@@ -118,17 +118,20 @@ Partial Public Class frmOption
         If CopyMember Is Nothing Then Return
 
         Dim pastePoint As Integer = SelectedRowMinIndex(dgvMember.SelectedRows)
+        ' Every copied row is read before the first is written over, so a copied row that is also
+        ' a target still gives its own values and style.
+        Dim copied As Object()() = CopyMember.Select(Function(r) New Object() {r.Cells(0).Value, r.Cells(1).Value, r.Cells(2).Value, r.DefaultCellStyle.Clone()}).ToArray()
 
-        For Each row As DataGridViewRow In CopyMember
+        For Each row As Object() In copied
             ' Paste overwrites rows from the topmost selected row. When it reaches the
             ' placeholder, a row is added first, so the values never go into the placeholder.
             If pastePoint >= dgvMember.Rows.Count - 1 Then dgvMember.Rows.Add()
 
-            dgvMember.Item(0, pastePoint).Value = row.Cells(0).Value
-            dgvMember.Item(1, pastePoint).Value = row.Cells(1).Value
-            dgvMember.Item(2, pastePoint).Value = row.Cells(2).Value
+            dgvMember.Item(0, pastePoint).Value = row(0)
+            dgvMember.Item(1, pastePoint).Value = row(1)
+            dgvMember.Item(2, pastePoint).Value = row(2)
 
-            dgvMember.Rows(pastePoint).DefaultCellStyle = row.DefaultCellStyle.Clone()
+            dgvMember.Rows(pastePoint).DefaultCellStyle = row(3)
 
             pastePoint += 1
         Next

@@ -636,20 +636,24 @@ Partial Public Class frmOption
         Dim index As Integer = SelectedRowMinIndex(dgvList.SelectedRows)
 
         'データの貼付
-        For Each row As System.Windows.Forms.DataGridViewRow In CopyGift
+        ' Every copied row is read before the first is written over, so a copied row that is also
+        ' a target still gives its own values.
+        Dim copied As Object()() = CopyGift.Select(Function(r) New Object() {r.Cells(0).Value, Nothing, r.Cells(2).Value, Nothing, _
+            r.Cells(4).Value, r.Cells(5).Value, r.Cells(6).Value, r.Cells(7).Value, r.Cells(8).Value, r.Cells(9).Value}).ToArray()
+        For Each row As Object() In copied
             '行を上書きするか新規追加か
             If index >= dgvList.Rows.Count - 1 Then dgvList.Rows.Add()
             ' Pasting overwrites rows from the topmost selected one downward and appends a row
             ' once it reaches the new-row position. Column 1 (preview) and column 3 (button) are
             ' not copied, because the preview is rebuilt from the path in column 2.
-            dgvList(0, index).Value = row.Cells(0).Value
-            dgvList(2, index).Value = row.Cells(2).Value
-            dgvList(4, index).Value = row.Cells(4).Value
-            dgvList(5, index).Value = row.Cells(5).Value
-            dgvList(6, index).Value = row.Cells(6).Value
-            dgvList(7, index).Value = row.Cells(7).Value
-            dgvList(8, index).Value = row.Cells(8).Value
-            dgvList(9, index).Value = row.Cells(9).Value
+            dgvList(0, index).Value = row(0)
+            dgvList(2, index).Value = row(2)
+            dgvList(4, index).Value = row(4)
+            dgvList(5, index).Value = row(5)
+            dgvList(6, index).Value = row(6)
+            dgvList(7, index).Value = row(7)
+            dgvList(8, index).Value = row(8)
+            dgvList(9, index).Value = row(9)
             index += 1
         Next
 

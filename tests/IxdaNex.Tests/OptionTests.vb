@@ -129,6 +129,13 @@ Public Class OptionTests
         SelectRows(g, 2, 3)
         op.cmnuListDelete.PerformClick()
         Assert.Equal({"Green", ""}, Column(g, 0))
+
+        ' Pasted over the rows it was copied from, each row still gives its own values.
+        SelectRows(g, 0, 1)
+        op.cmnuListCopy.PerformClick()
+        SelectRows(g, 1)
+        op.cmnuListPaste.PerformClick()
+        Assert.Equal({"Green", "Green", ""}, Column(g, 0))
     End Sub
 
     <Fact>
@@ -280,6 +287,14 @@ Public Class OptionTests
         Assert.Equal({bobColour.ToArgb, Color.White.ToArgb, Color.Red.ToArgb}, AppSet.Players.Member.Select(Function(m) m.Color.ToArgb))
         Assert.Equal(back, AppSet.MainBackColor)
         Assert.Equal("Bob", main.lblPlayer.Text)
+
+        op = Options(main)
+        SelectRows(g, 0, 1)
+        op.cmnuMemberCopy.PerformClick()
+        SelectRows(g, 1)
+        op.cmnuMemberPaste.PerformClick()
+        Assert.Equal({"Bob", "Bob", "Player3"}, Column(g, 1))
+        Assert.Equal(Color.White.ToArgb, g.Rows(2).DefaultCellStyle.ForeColor.ToArgb)
     End Sub
 
     <Fact>
