@@ -275,7 +275,7 @@ Partial Public Class frmOption
     Private Sub cmnuMember_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmnuMember.Opening
         ' Editing items need a selected row that is not the placeholder. Paste items also need an
         ' earlier copy or cut.
-        Dim flg As Boolean = (dgvMember.SelectedRows.Count > 0 And dgvMember.CurrentRow.IsNewRow = False)
+        Dim flg As Boolean = (dgvMember.SelectedRows.Count > 0 AndAlso dgvMember.CurrentRow.IsNewRow = False)
         cmnuMemberAdd.Enabled = flg
         cmnuMemberDelete.Enabled = flg
         cmnuMemberCopy.Enabled = flg

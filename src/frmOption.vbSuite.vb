@@ -723,7 +723,7 @@ Partial Public Class frmOption
         Dim dgv As DataGridView = CType(sender, DataGridView)
 
         '行インデックスが負でなく、行が空でなければ
-        If (e.RowIndex >= 0) And (Not dgv(0, e.RowIndex).Value Is Nothing) Then
+        If (e.RowIndex >= 0) AndAlso (Not dgv(0, e.RowIndex).Value Is Nothing) Then
             'D&D 対応。第０列目 順序番号
             If e.ColumnIndex = 0 Then e.Value = e.RowIndex + 1
         End If
@@ -775,7 +775,7 @@ Partial Public Class frmOption
 
         ' Editing is disabled while the current row is the new row. Paste needs CopyGift not to be
         ' Nothing, so an empty CopyGift still enables it.
-        Dim sb As Boolean = ((dgvList.SelectedRows.Count > 0) And (Not dgvList.CurrentRow.IsNewRow))
+        Dim sb As Boolean = ((dgvList.SelectedRows.Count > 0) AndAlso (Not dgvList.CurrentRow.IsNewRow))
 
         cmnuListAdd.Enabled = sb
         cmnuListDelete.Enabled = sb

@@ -171,6 +171,9 @@ Public Class OptionTests
 
         op.btnAllDelete.PerformClick()
         Assert.Empty(Column(g, 0))
+        op.cmnuList.Show(g, Point.Empty)
+        Assert.False(op.cmnuListCopy.Enabled)
+        op.cmnuList.Close()
 
         asked = bulkAdd("""Blue.png""", "Yes")
         Assert.StartsWith("パネル数がリスト総数に比べてだいぶ多いです。", asked.Single())
