@@ -566,7 +566,7 @@ Public Class frmMain
 
             '音楽ファイル長さ調査
             Dim waitsnd As String = AppSet.WaitSound
-            Dim buf As New System.Text.StringBuilder(" ", 20)
+            Dim buf As New System.Text.StringBuilder(20)
             mciSendString("open """ & waitsnd & """", Nothing, 0, IntPtr.Zero)
             mciSendString("status """ & waitsnd & """ length", buf, buf.Capacity, IntPtr.Zero)
             mciSendString("close """ & waitsnd & """", Nothing, 0, IntPtr.Zero)

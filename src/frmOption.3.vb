@@ -443,7 +443,7 @@ Partial Public Class frmOption
                 If System.IO.File.Exists(file) Then
                     ' The buffer's capacity of 20 is passed to mciSendString as the maximum length
                     ' of the reply.
-                    Dim sb As New StringBuilder(" ", 20)
+                    Dim sb As New StringBuilder(20)
                     Try
                         mciSendString("open """ & file & """", Nothing, 0, Nothing)
                         mciSendString("status """ & file & """ length", sb, sb.Capacity, Nothing)
