@@ -610,6 +610,7 @@ Public Class frmMain
         pnlGift.Location = btn.Location
         pnlGift.BringToFront()
         GiftName = ""
+        If GiftImage IsNot Nothing Then GiftImage.Dispose()
         GiftImage = Nothing
 
         If AppSet.Effect Then
@@ -975,6 +976,8 @@ Public Class frmMain
     End Sub
 
     Private Sub Image_Set(ByVal File As String)
+        ' The picture loaded before is released, so its file is not held open.
+        If GiftImage IsNot Nothing Then GiftImage.Dispose()
         Try
             If IO.File.Exists(File) Then
                 GiftImage = Image.FromFile(File)

@@ -63,10 +63,13 @@ Public Class BoardTests
         Assert.Equal("", Panel(main, 1).Text)
         Assert.NotNull(Panel(main, 1).Image)
 
+        Dim first As Image = CType(Field(main, "GiftImage"), Image)
         AppSet.Effect = False
         Assert.Equal({"Red"}, Open(main, 2))
         Assert.Equal(main.pnlMain.Size, main.pnlGift.Size)
         Assert.NotNull(Panel(main, 2).Image)
+        ' The picture loaded before is released, not left holding its file.
+        Assert.Throws(Of ArgumentException)(Function() first.Width)
     End Sub
 
     <Fact>
