@@ -83,6 +83,11 @@ Partial Public Class frmOption
     ''' unset color have to test IsEmpty.
     ''' </summary>
     Private GiftFontColorBuf As Color                       'フォントカラーの覚書
+    ''' <summary>
+    ''' The prize grid's previews, one per picture file, made once and reused by every formatting
+    ''' pass. Each is a copy, so the file itself is not held open.
+    ''' </summary>
+    Private PreviewImages As New Dictionary(Of String, Bitmap)
 #End Region
 
 #Region "コンストラクタ、デストラクタ"

@@ -450,13 +450,18 @@ Partial Public Class frmOption
 
         '画像セルの書式処理
         If e.ColumnIndex = 1 Then
-            ' The preview in column 1 is not stored. It is rebuilt from the path in column 2 on
+            ' The preview in column 1 is not stored. It is taken from the path in column 2 on
             ' each formatting pass, and a missing file shows the column's NullValue.
             Dim dgvbtn As DataGridViewCell = dgv(2, e.RowIndex)
             If Not dgvbtn.Value Is Nothing Then
                 Dim ps As String = dgvbtn.Value.ToString
                 If IO.File.Exists(ps) Then
-                    e.Value = New System.Drawing.Bitmap(ps)
+                    If Not PreviewImages.ContainsKey(ps) Then
+                        Using img As New System.Drawing.Bitmap(ps)
+                            PreviewImages(ps) = New System.Drawing.Bitmap(img)
+                        End Using
+                    End If
+                    e.Value = PreviewImages(ps)
                 Else
                     e.Value = clmImage.DefaultCellStyle.NullValue
                 End If

@@ -51,6 +51,7 @@ Public Class OptionTests
         op.Refresh()
         Assert.Equal({"Red", "Green", "Blue"}, Column(op.dgvList, 0))
         Assert.All(Enumerable.Range(0, 3), Sub(row) Assert.IsType(Of Bitmap)(op.dgvList(1, row).FormattedValue))
+        Assert.Same(op.dgvList(1, 0).FormattedValue, op.dgvList(1, 0).FormattedValue)
         Assert.Null(op.dgvList(1, 3).FormattedValue)
 
         op.dgvList(0, 0).Value = "Rose"
