@@ -297,8 +297,9 @@ Public Class frmMain
                         If PanelInfo(n).Showing Then
                             Dim f As String = GiftListMain.Item(PanelInfo(n).GiftIndex).ImageFile
                             If System.IO.File.Exists(f) Then
-                                Dim i As Image = Image.FromFile(f)
-                                .Image = New Bitmap(i, Scalling(i, New Size(.Width, .Height)))
+                                Using i As Image = Image.FromFile(f)
+                                    .Image = New Bitmap(i, Scalling(i, New Size(.Width, .Height)))
+                                End Using
                             End If
                         End If
 
@@ -345,14 +346,16 @@ Public Class frmMain
         End If
 
         Dim s As SizeF
+        Dim g As Graphics = btn.CreateGraphics
         Do
-            s = btn.CreateGraphics.MeasureString(text, font)
+            s = g.MeasureString(text, font)
 
             If s.Width < (btn.Width - 20) AndAlso s.Height < (btn.Height - 20) Then Exit Do
             If font.Size <= 0.5 Then Exit Do
 
             font = New Font(font.Name, font.Size - 0.5)
         Loop
+        g.Dispose()
 
         If bCrMax Then
             btn.TextAlign = Drawing.ContentAlignment.MiddleLeft
@@ -465,6 +468,7 @@ Public Class frmMain
 
         Dim g As Graphics = pictGift.CreateGraphics
         g.Clear(pictGift.BackColor)
+        g.Dispose()
 
         pnlGift.Size = btn.Size
         pnlGift.Location = btn.Location
@@ -605,6 +609,7 @@ Public Class frmMain
 
         Dim g As Graphics = pictGift.CreateGraphics
         g.Clear(pictGift.BackColor)
+        g.Dispose()
 
         pnlGift.Size = btn.Size
         pnlGift.Location = btn.Location
@@ -798,8 +803,11 @@ Public Class frmMain
         ' The whole name is drawn as a path so it can be filled and outlined. Lines that still
         ' overflow are cut with an ellipsis.
         gp.AddString(Me.GiftName, fnt.FontFamily, fnt.Style, fnt.Size, baserect, sformat)
-        e.Graphics.FillPath(New SolidBrush(AppSet.GiftNameFontColor), gp)
-        e.Graphics.DrawPath(New Pen(Color_check(AppSet.GiftNameFontColor, Color.Black)), gp)
+        Using brush As New SolidBrush(AppSet.GiftNameFontColor), pen As New Pen(Color_check(AppSet.GiftNameFontColor, Color.Black))
+            e.Graphics.FillPath(brush, gp)
+            e.Graphics.DrawPath(pen, gp)
+        End Using
+        gp.Dispose()
     End Sub
 
     Private Sub pictGift_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pictGift.Click
@@ -1181,6 +1189,7 @@ Public Class frmMain
         ' The old buttons are removed before Panel_Init creates a new set.
         For Each btn As Button In btnPanels
             pnlMain.Controls.Remove(btn)
+            btn.Dispose()
         Next
 
         Call Panel_Init()
@@ -1207,6 +1216,7 @@ Public Class frmMain
     Public Sub OptionChange()
         For Each btn As Button In btnPanels
             pnlMain.Controls.Remove(btn)
+            btn.Dispose()
         Next
 
         Call Panel_Init()
