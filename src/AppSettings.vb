@@ -109,7 +109,7 @@ Public Class AppSettings
             If gnFont IsNot Nothing Then
                 gnFont = New Font(gnFont.Name, gnFont.Size, Value)
             Else
-                gnFont = New Font("MS UI Gothic", Value)
+                gnFont = New Font("MS UI Gothic", 9, Value)
             End If
         End Set
     End Property

@@ -186,9 +186,9 @@ Partial Public Class frmOption
                                        giftItem.Delay, Nothing, _
                                        giftItem.DefaultString1, giftItem.DefaultString2})
 
-            ' If the value cannot be set, the sound falls back to なし.
+            ' A sound that is not in the column's list, or cannot be set, falls back to なし.
             Try
-                If giftItem.Sound <> "" Then
+                If giftItem.Sound <> "" AndAlso CType(dgvList.Columns(7), DataGridViewComboBoxColumn).Items.Contains(giftItem.Sound) Then
                     dgvList.Rows(buf).Cells(7).Value = giftItem.Sound
                 Else
                     dgvList.Rows(buf).Cells(7).Value = "なし"

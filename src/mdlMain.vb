@@ -109,14 +109,17 @@ Module mdlMain
     End Sub
 
     Private Sub PlaySoundSync()
+        ' A player replaced by a newer call returns here when it is stopped; only the current
+        ' player's thread clears the status, which the newer sound may have set.
+        Dim current As SoundPlayer = player
 
         Try
             playerStatus = 1
-            player.PlaySync()
-            playerStatus = 0
+            current.PlaySync()
+            If current Is player Then playerStatus = 0
         Catch ex As Exception
             ' Reset on failure too, or WaitSound would loop forever.
-            playerStatus = 0
+            If current Is player Then playerStatus = 0
             MessageBox.Show(ex.Message, _
                 "再生エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -149,6 +152,9 @@ Module mdlMain
         Private Val() As Integer
         Private mCount As Integer
         Private Index As Integer
+        ' One generator for every instance and cycle: a new time-seeded one in the same tick would
+        ' repeat the same order.
+        Private Shared rand As New Random
 
         Public Sub New()
             Me.New(1)
@@ -171,7 +177,6 @@ Module mdlMain
                 w(i) = i
             Next
 
-            Dim rand As New Random
             Dim k As Integer = n
             Dim p As Integer
             Dim j As Integer
