@@ -690,7 +690,8 @@ Public Class frmMain
                 Next f
             Next opt
 
-            Dim rand As New MyRandom(pathcnt)
+            ' With no picture in the folder, path(0) stays Nothing and the wait draws none.
+            Dim rand As New MyRandom(Math.Max(pathcnt, 1))
             Dim pathnum As Integer
             Do
                 pathnum = rand.NextRand

@@ -60,6 +60,9 @@ Public Class WaitTests
 
     <Fact>
     Public Sub TheWaitShowsThePicturesOfTheWaitPictureFolder()
+        ' With no picture there yet, the wait shows none and the prize follows.
+        Suspense(Prizes("Red"), 1)
+        CloseAll()
         Directory.CreateDirectory(WaitFolder)
         Picture("Magenta", WaitFolder)
         Picture("Cyan", WaitFolder)
