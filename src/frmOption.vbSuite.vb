@@ -55,10 +55,12 @@ Partial Public Class frmOption
             If [of].ShowDialog = DialogResult.OK Then
                 '一時的にリストをコピー
                 Dim InportList As New GiftList
-                ' The file is read into a new GiftList, not GiftListMain.
-                InportList.ReadXml([of].FileName, InportList)
-                'リストを開く
-                OpenList(InportList)
+                ' The file is read into a new GiftList, not GiftListMain. A file that fails to load
+                ' leaves the grid as it was.
+                If InportList.ReadXml([of].FileName, InportList) = DialogResult.OK Then
+                    'リストを開く
+                    OpenList(InportList)
+                End If
             End If
 
         End Using

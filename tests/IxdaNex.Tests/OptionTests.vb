@@ -232,6 +232,16 @@ Public Class OptionTests
         written.ReadXml(exported, written)
         Assert.Equal({1, 3, 0}, {written.Item(0).PanelNumber1, written.Item(1).PanelNumber1, written.Item(2).PanelNumber1})
 
+        ' A file that fails to load leaves the grid as it was.
+        Dim broken As String = Path.Combine(AppDir, "broken.glf")
+        File.WriteAllText(broken, "<GiftList><Items>")
+        OnNextDialog(Sub(dialog)
+                         AnswerDialogs("OK")
+                         ChooseFile(dialog, broken)
+                     End Sub)
+        op.btnImport.PerformClick()
+        Assert.Equal({"Red", "Green", "Blue"}, Column(op.dgvList, 0))
+
         op.btnAllDelete.PerformClick()
         OnNextDialog(Sub(dialog) ChooseFile(dialog, exported))
         op.btnImport.PerformClick()
