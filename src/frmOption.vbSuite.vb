@@ -652,7 +652,7 @@ Partial Public Class frmOption
             If index >= dgvList.Rows.Count - 1 Then dgvList.Rows.Add()
             ' Pasting overwrites rows from the topmost selected one downward and appends a row
             ' once it reaches the new-row position. Column 1 (preview) and column 3 (button) are
-            ' not copied, because the preview is rebuilt from the path in column 2.
+            ' not copied, because the preview comes from the path in column 2.
             dgvList(0, index).Value = row(0)
             dgvList(2, index).Value = row(2)
             dgvList(4, index).Value = row(4)
