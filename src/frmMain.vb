@@ -177,6 +177,8 @@ Public Class frmMain
 
             Dim rand As New Random()
             Dim panelmax As Integer = PanelInfo.Length - 1
+            ' Panel strings go only to the playable panels that the board holds.
+            Dim playable As Integer = Math.Min(ct, PanelInfo.Length)
             Dim rnum As Integer
             Dim cnt As Integer
 
@@ -194,7 +196,7 @@ Public Class frmMain
                         For cnt = 0 To panelmax
                             ' The first try is random and the next ones step on through the
                             ' playable panels, so a free one is found whenever there is one.
-                            rnum = If(cnt = 0, rand.Next(Math.Min(ct, PanelInfo.Length)), (rnum + 1) Mod Math.Min(ct, PanelInfo.Length))
+                            rnum = If(cnt = 0, rand.Next(playable), (rnum + 1) Mod playable)
                             'すでに別の景品が入れられていないか確認
                             If PanelInfo(rnum).GiftIndex = -1 Then
                                 Exit For
@@ -219,7 +221,7 @@ Public Class frmMain
                     Else
                         'パネル指定がない場合、ランダム配置
                         For cnt = 0 To panelmax
-                            rnum = If(cnt = 0, rand.Next(Math.Min(ct, PanelInfo.Length)), (rnum + 1) Mod Math.Min(ct, PanelInfo.Length))
+                            rnum = If(cnt = 0, rand.Next(playable), (rnum + 1) Mod playable)
                             'すでに別の景品が入れられていないか確認
                             If PanelInfo(rnum).GiftIndex = -1 Then
                                 Exit For
