@@ -90,9 +90,9 @@ Partial Public Class frmOption
         For Each file As String In files
             soundColumn.Items.Add(Path.GetFileName(file))
         Next
-        ' Index 7 must match the Cells(7) writes in OpenList. The rows added there leave Nothing
-        ' in that slot.
-        dgvList.Columns.Insert(7, soundColumn)
+        ' The column goes in at SOUND_INDEX, where OpenList writes each sound. The rows added
+        ' there leave Nothing in that slot.
+        dgvList.Columns.Insert(SOUND_INDEX, soundColumn)
         soundColumn.Name = "clmSound"
         Dim soundStyle As New DataGridViewCellStyle
         soundStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -188,13 +188,13 @@ Partial Public Class frmOption
 
             ' A sound that is not in the column's list, or cannot be set, falls back to なし.
             Try
-                If giftItem.Sound <> "" AndAlso CType(dgvList.Columns(7), DataGridViewComboBoxColumn).Items.Contains(giftItem.Sound) Then
-                    dgvList.Rows(buf).Cells(7).Value = giftItem.Sound
+                If giftItem.Sound <> "" AndAlso CType(dgvList.Columns(SOUND_INDEX), DataGridViewComboBoxColumn).Items.Contains(giftItem.Sound) Then
+                    dgvList.Rows(buf).Cells(SOUND_INDEX).Value = giftItem.Sound
                 Else
-                    dgvList.Rows(buf).Cells(7).Value = "なし"
+                    dgvList.Rows(buf).Cells(SOUND_INDEX).Value = "なし"
                 End If
             Catch ex As Exception
-                dgvList.Rows(buf).Cells(7).Value = "なし"
+                dgvList.Rows(buf).Cells(SOUND_INDEX).Value = "なし"
             End Try
 
             giftItem = Nothing
@@ -209,7 +209,7 @@ Partial Public Class frmOption
             Dim column As Integer
             Dim listCount As Integer
 
-            ofd.Filter = "画像ファイル|*.jpg;*.jpeg;*.png;*.gif;*.bmp;*.tif;*.tiff"
+            ofd.Filter = "画像ファイル|" & ImageFiles
             ofd.Multiselect = True
             ofd.Title = "景品リストに追加する画像ファイルを選択してください。"
             ofd.InitialDirectory = AppSet.ImageFolder
@@ -300,7 +300,7 @@ Partial Public Class frmOption
                                                       file, Nothing,
                                                       0, 0, 0, "なし"})
                         ' The placeholder row stays last, so the row just added sits at Count - 2.
-                        dgvList(1, dgvList.Rows.Count - 2).Value = New Bitmap(file)
+                        dgvList(IMAGE_INDEX, dgvList.Rows.Count - 2).Value = New Bitmap(file)
 
                         listCount = listCount - 1
                         prgBar.Value = prgBar.Maximum - listCount

@@ -94,7 +94,7 @@ Partial Public Class frmOption
             '空行出ない場合
             If Not (rw.IsNewRow) Then
 
-                obj = rw.Cells(0).Value
+                obj = rw.Cells(NAME_INDEX).Value
                 If Not obj Is Nothing Then
                     Name = obj.ToString
                 Else
@@ -102,7 +102,7 @@ Partial Public Class frmOption
                 End If
 
                 ' Column 2 is where the image picker writes the chosen file path.
-                obj = rw.Cells(2).Value
+                obj = rw.Cells(IMAGEFILE_INDEX).Value
                 If Not obj Is Nothing Then
                     Explanation = obj.ToString
                 Else
@@ -112,7 +112,7 @@ Partial Public Class frmOption
                 ' Only values above the panel total are rejected. For example, 5 columns by 4 rows
                 ' make 20 panels, so 21 fails. An empty or non-numeric cell means unassigned and
                 ' is stored as 0.
-                obj = rw.Cells(4).Value
+                obj = rw.Cells(PANELNUMBER1_INDEX).Value
                 If Not obj Is Nothing AndAlso IsNumeric(obj.ToString) Then
                     PanelNumber = Convert.ToInt32(obj.ToString)
 
@@ -139,7 +139,7 @@ Partial Public Class frmOption
                     PanelNumber = 0
                 End If
 
-                obj = rw.Cells(5).Value
+                obj = rw.Cells(PANELNUMBER2_INDEX).Value
                 If Not obj Is Nothing AndAlso IsNumeric(obj.ToString) Then
                     HitNumber = Convert.ToInt32(obj.ToString)
 
@@ -165,14 +165,14 @@ Partial Public Class frmOption
                 End If
 
                 ' An empty or non-numeric column 6 is stored as 0.
-                obj = rw.Cells(6).Value
+                obj = rw.Cells(DELAY_INDEX).Value
                 If Not obj Is Nothing AndAlso IsNumeric(obj.ToString) Then
                     i = Convert.ToInt32(obj.ToString)
                 Else
                     i = 0
                 End If
 
-                obj = rw.Cells(7).Value
+                obj = rw.Cells(SOUND_INDEX).Value
                 If Not obj Is Nothing Then
                     Event_ = obj.ToString
                     ' The combo's "なし" entry means no event and is stored as an empty string.
@@ -181,14 +181,14 @@ Partial Public Class frmOption
                     Event_ = ""
                 End If
 
-                obj = rw.Cells(8).Value
+                obj = rw.Cells(DEFAULTSTR1_INDEX).Value
                 If Not obj Is Nothing Then
                     Img = obj.ToString
                 Else
                     Img = ""
                 End If
 
-                obj = rw.Cells(9).Value
+                obj = rw.Cells(DEFAULTSTR2_INDEX).Value
                 If Not obj Is Nothing Then
                     ss1 = obj.ToString
                 Else
@@ -234,7 +234,7 @@ Partial Public Class frmOption
         For Each rw As DataGridViewRow In dgvList.Rows
             ' The new-row placeholder holds no committed values and is not counted.
             If Not rw.IsNewRow Then
-                obj = rw.Cells(4).Value
+                obj = rw.Cells(PANELNUMBER1_INDEX).Value
                 If Not obj Is Nothing AndAlso IsNumeric(obj.ToString) Then
                     If Convert.ToInt32(obj.ToString) = num Then
                         i += 1
@@ -244,7 +244,7 @@ Partial Public Class frmOption
                 ' A number may appear only once across both column 4 and column 5 of all rows, so
                 ' both columns feed one count. For example, 7 as one row's panel and 7 as another
                 ' row's hit number gives a count of 2, and the check fails.
-                obj = rw.Cells(5).Value
+                obj = rw.Cells(PANELNUMBER2_INDEX).Value
                 If Not obj Is Nothing AndAlso IsNumeric(obj.ToString) Then
                     If Convert.ToInt32(obj.ToString) = num Then
                         i += 1
@@ -326,17 +326,17 @@ Partial Public Class frmOption
             Dim obj As Object
             For i As Integer = 0 To playercount
                 'プレイヤー名
-                obj = dgvMember(1, i).Value
+                obj = dgvMember(MemberName_INDEX, i).Value
                 If obj Is Nothing Then
                     'プレイヤー名が、空の場合はデフォルトのエントリー名を付加する
                     names(i) = "Player" & CStr(i + 1)
                     ' The default name is written back so the grid matches what is saved.
-                    dgvMember(1, i).Value = names(i)
+                    dgvMember(MemberName_INDEX, i).Value = names(i)
                 Else
                     names(i) = obj.ToString
                 End If
                 '色
-                obj = dgvMember(2, i).Value
+                obj = dgvMember(MemberColor_INDEX, i).Value
                 Try
                     ' Column 2 holds either Color.Name of an unnamed colour, which is its ARGB in
                     ' hex, or a colour name. Hex is tried first: "ff8040c0" parses in base 16 to a
@@ -385,28 +385,28 @@ Partial Public Class frmOption
         Dim dgv As DataGridView = CType(sender, DataGridView)
 
         '画像アイテムのボタンをクリックすると、ファイル選択ダイアログを表示
-        If ((e.ColumnIndex = 3) And (e.RowIndex >= 0)) Then
+        If ((e.ColumnIndex = IMAGEDIALOG_INDEX) And (e.RowIndex >= 0)) Then
 
             Using ofdImg As New OpenFileDialog
-                If Not dgv(2, e.RowIndex).Value Is Nothing Then
+                If Not dgv(IMAGEFILE_INDEX, e.RowIndex).Value Is Nothing Then
                     'すでに登録されている場合、そのファイルを選択しておく
-                    ofdImg.FileName = dgv(2, e.RowIndex).Value.ToString
+                    ofdImg.FileName = dgv(IMAGEFILE_INDEX, e.RowIndex).Value.ToString
                 Else
                     'これから登録する場合、前回のフォルダを開く
                     ofdImg.InitialDirectory = AppSet.ImageFolder
                 End If
                 'ファイル選択オプションを設定
-                ofdImg.Filter = "画像ファイル|*.jpg;*.jpeg;*.png;*.gif;*.bmp;*.tif;*.tiff"
+                ofdImg.Filter = "画像ファイル|" & ImageFiles
                 'ダイアログを表示し、成功ならファイルPathとBitmapイメージを格納する
                 If ofdImg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     'フォルダを記憶して置く
                     AppSet.ImageFolder = System.IO.Path.GetDirectoryName(ofdImg.FileName)
                     ' The folder is remembered so the next pick for an empty row opens there.
-                    dgv(2, e.RowIndex).Value = ofdImg.FileName
-                    dgv(1, e.RowIndex).Value = New System.Drawing.Bitmap(ofdImg.FileName)
+                    dgv(IMAGEFILE_INDEX, e.RowIndex).Value = ofdImg.FileName
+                    dgv(IMAGE_INDEX, e.RowIndex).Value = New System.Drawing.Bitmap(ofdImg.FileName)
                     ' The file name without extension becomes the name only if the name cell is
                     ' empty. For example, cake.png gives "cake".
-                    If dgv(0, e.RowIndex).Value Is Nothing Then dgv(0, e.RowIndex).Value = System.IO.Path.GetFileNameWithoutExtension(ofdImg.FileName)
+                    If dgv(NAME_INDEX, e.RowIndex).Value Is Nothing Then dgv(NAME_INDEX, e.RowIndex).Value = System.IO.Path.GetFileNameWithoutExtension(ofdImg.FileName)
                 End If
             End Using
 
@@ -423,9 +423,9 @@ Partial Public Class frmOption
         Try
             Dim dgv As DataGridView = CType(sender, DataGridView)
 
-            If (e.ColumnIndex = 1) And (e.RowIndex >= 0) Then
+            If (e.ColumnIndex = IMAGE_INDEX) And (e.RowIndex >= 0) Then
                 'ファイルパス取得
-                Dim fpath As String = dgv(2, e.RowIndex).Value.ToString
+                Dim fpath As String = dgv(IMAGEFILE_INDEX, e.RowIndex).Value.ToString
                 ' Process.Start hands the path to the shell, which opens it in its default
                 ' program.
                 If IO.File.Exists(fpath) Then
@@ -451,10 +451,10 @@ Partial Public Class frmOption
         If e.RowIndex < 0 Then Exit Sub
 
         '画像セルの書式処理
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = IMAGE_INDEX Then
             ' The preview in column 1 is not stored. It is taken from the path in column 2 on
             ' each formatting pass, and a missing file shows the column's NullValue.
-            Dim dgvbtn As DataGridViewCell = dgv(2, e.RowIndex)
+            Dim dgvbtn As DataGridViewCell = dgv(IMAGEFILE_INDEX, e.RowIndex)
             If Not dgvbtn.Value Is Nothing Then
                 Dim ps As String = dgvbtn.Value.ToString
                 If IO.File.Exists(ps) Then
@@ -645,22 +645,22 @@ Partial Public Class frmOption
         'データの貼付
         ' Every copied row is read before the first is written over, so a copied row that is also
         ' a target still gives its own values.
-        Dim copied As Object()() = CopyGift.Select(Function(r) New Object() {r.Cells(0).Value, Nothing, r.Cells(2).Value, Nothing, _
-            r.Cells(4).Value, r.Cells(5).Value, r.Cells(6).Value, r.Cells(7).Value, r.Cells(8).Value, r.Cells(9).Value}).ToArray()
+        Dim copied As Object()() = CopyGift.Select(Function(r) New Object() {r.Cells(NAME_INDEX).Value, Nothing, r.Cells(IMAGEFILE_INDEX).Value, Nothing, _
+            r.Cells(PANELNUMBER1_INDEX).Value, r.Cells(PANELNUMBER2_INDEX).Value, r.Cells(DELAY_INDEX).Value, r.Cells(SOUND_INDEX).Value, r.Cells(DEFAULTSTR1_INDEX).Value, r.Cells(DEFAULTSTR2_INDEX).Value}).ToArray()
         For Each row As Object() In copied
             '行を上書きするか新規追加か
             If index >= dgvList.Rows.Count - 1 Then dgvList.Rows.Add()
             ' Pasting overwrites rows from the topmost selected one downward and appends a row
             ' once it reaches the new-row position. Column 1 (preview) and column 3 (button) are
             ' not copied, because the preview comes from the path in column 2.
-            dgvList(0, index).Value = row(0)
-            dgvList(2, index).Value = row(2)
-            dgvList(4, index).Value = row(4)
-            dgvList(5, index).Value = row(5)
-            dgvList(6, index).Value = row(6)
-            dgvList(7, index).Value = row(7)
-            dgvList(8, index).Value = row(8)
-            dgvList(9, index).Value = row(9)
+            dgvList(NAME_INDEX, index).Value = row(NAME_INDEX)
+            dgvList(IMAGEFILE_INDEX, index).Value = row(IMAGEFILE_INDEX)
+            dgvList(PANELNUMBER1_INDEX, index).Value = row(PANELNUMBER1_INDEX)
+            dgvList(PANELNUMBER2_INDEX, index).Value = row(PANELNUMBER2_INDEX)
+            dgvList(DELAY_INDEX, index).Value = row(DELAY_INDEX)
+            dgvList(SOUND_INDEX, index).Value = row(SOUND_INDEX)
+            dgvList(DEFAULTSTR1_INDEX, index).Value = row(DEFAULTSTR1_INDEX)
+            dgvList(DEFAULTSTR2_INDEX, index).Value = row(DEFAULTSTR2_INDEX)
             index += 1
         Next
 
@@ -688,14 +688,14 @@ Partial Public Class frmOption
         For Each row As System.Windows.Forms.DataGridViewRow In CopyGift
             ' Blank rows equal to CopyGift.Length were inserted above, so these assignments fill
             ' new rows and never overwrite existing ones.
-            dgvList(0, index).Value = row.Cells(0).Value
-            dgvList(2, index).Value = row.Cells(2).Value
-            dgvList(4, index).Value = row.Cells(4).Value
-            dgvList(5, index).Value = row.Cells(5).Value
-            dgvList(6, index).Value = row.Cells(6).Value
-            dgvList(7, index).Value = row.Cells(7).Value
-            dgvList(8, index).Value = row.Cells(8).Value
-            dgvList(9, index).Value = row.Cells(9).Value
+            dgvList(NAME_INDEX, index).Value = row.Cells(NAME_INDEX).Value
+            dgvList(IMAGEFILE_INDEX, index).Value = row.Cells(IMAGEFILE_INDEX).Value
+            dgvList(PANELNUMBER1_INDEX, index).Value = row.Cells(PANELNUMBER1_INDEX).Value
+            dgvList(PANELNUMBER2_INDEX, index).Value = row.Cells(PANELNUMBER2_INDEX).Value
+            dgvList(DELAY_INDEX, index).Value = row.Cells(DELAY_INDEX).Value
+            dgvList(SOUND_INDEX, index).Value = row.Cells(SOUND_INDEX).Value
+            dgvList(DEFAULTSTR1_INDEX, index).Value = row.Cells(DEFAULTSTR1_INDEX).Value
+            dgvList(DEFAULTSTR2_INDEX, index).Value = row.Cells(DEFAULTSTR2_INDEX).Value
             index += 1
         Next
     End Sub
@@ -730,9 +730,9 @@ Partial Public Class frmOption
         Dim dgv As DataGridView = CType(sender, DataGridView)
 
         '行インデックスが負でなく、行が空でなければ
-        If (e.RowIndex >= 0) AndAlso (Not dgv(0, e.RowIndex).Value Is Nothing) Then
+        If (e.RowIndex >= 0) AndAlso (Not dgv(MemberTurn_INDEX, e.RowIndex).Value Is Nothing) Then
             'D&D 対応。第０列目 順序番号
-            If e.ColumnIndex = 0 Then e.Value = e.RowIndex + 1
+            If e.ColumnIndex = MemberTurn_INDEX Then e.Value = e.RowIndex + 1
         End If
 
     End Sub
@@ -744,8 +744,8 @@ Partial Public Class frmOption
         Dim dgv As DataGridView = CType(sender, DataGridView)
 
         'カラーボタンをクリックすると、カラーダイアログを表示
-        If ((e.ColumnIndex = 2) And (e.RowIndex >= 0)) Then
-            Dim objColor As Object = dgv(2, e.RowIndex).Value
+        If ((e.ColumnIndex = MemberColor_INDEX) And (e.RowIndex >= 0)) Then
+            Dim objColor As Object = dgv(MemberColor_INDEX, e.RowIndex).Value
 
             Using cdColor As New ColorDialog
                 'カラーダイアログを表示し、成功ならカラーを格納する
@@ -759,7 +759,7 @@ Partial Public Class frmOption
                 If cdColor.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     ' Storing Color.Name keeps column 2 in the hex-or-name form parsed back in
                     ' btnOK and above.
-                    dgvMember(2, e.RowIndex).Value = cdColor.Color.Name
+                    dgvMember(MemberColor_INDEX, e.RowIndex).Value = cdColor.Color.Name
                     ' The row is drawn on the board background with the player colour as text, so
                     ' it previews how the colour will look.
                     dgvMember.Rows(e.RowIndex).DefaultCellStyle.BackColor = btnBackColor.BackColor
@@ -814,12 +814,12 @@ Partial Public Class frmOption
         Dim bc As Color = btnBackColor.BackColor
         Dim fc As Color = GetForeColor(btnBackColor.BackColor)
         For i As Integer = index To index + nPlayerCount - 1
-            dgvMember(0, i).Value = i + 1
+            dgvMember(MemberTurn_INDEX, i).Value = i + 1
             ' Numbering starts from the row count before the insert, which includes the new row.
             ' For example, 3 players plus the new row give 4, so two added rows are named Player4
             ' and Player5 wherever they are inserted.
-            dgvMember(1, i).Value = "Player" & CStr(RangeMin)
-            dgvMember(2, i).Value = fc.Name
+            dgvMember(MemberName_INDEX, i).Value = "Player" & CStr(RangeMin)
+            dgvMember(MemberColor_INDEX, i).Value = fc.Name
             dgvMember.Rows(i).DefaultCellStyle.BackColor = bc
             dgvMember.Rows(i).DefaultCellStyle.ForeColor = fc
             RangeMin += 1

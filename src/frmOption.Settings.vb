@@ -19,9 +19,9 @@ Partial Public Class frmOption
         End Sub
 
         Public Sub SetData(ByVal row As DataGridViewRow)
-            Me.Turn = row.Cells(0).Value
-            Me.Name = row.Cells(1).Value
-            Me.Color = row.Cells(2).Value
+            Me.Turn = row.Cells(MemberTurn_INDEX).Value
+            Me.Name = row.Cells(MemberName_INDEX).Value
+            Me.Color = row.Cells(MemberColor_INDEX).Value
             Me.CellStyle = row.DefaultCellStyle
 
         End Sub
@@ -120,16 +120,16 @@ Partial Public Class frmOption
         Dim pastePoint As Integer = SelectedRowMinIndex(dgvMember.SelectedRows)
         ' Every copied row is read before the first is written over, so a copied row that is also
         ' a target still gives its own values and style.
-        Dim copied As Object()() = CopyMember.Select(Function(r) New Object() {r.Cells(0).Value, r.Cells(1).Value, r.Cells(2).Value, r.DefaultCellStyle.Clone()}).ToArray()
+        Dim copied As Object()() = CopyMember.Select(Function(r) New Object() {r.Cells(MemberTurn_INDEX).Value, r.Cells(MemberName_INDEX).Value, r.Cells(MemberColor_INDEX).Value, r.DefaultCellStyle.Clone()}).ToArray()
 
         For Each row As Object() In copied
             ' Paste overwrites rows from the topmost selected row. When it reaches the
             ' placeholder, a row is added first, so the values never go into the placeholder.
             If pastePoint >= dgvMember.Rows.Count - 1 Then dgvMember.Rows.Add()
 
-            dgvMember.Item(0, pastePoint).Value = row(0)
-            dgvMember.Item(1, pastePoint).Value = row(1)
-            dgvMember.Item(2, pastePoint).Value = row(2)
+            dgvMember.Item(MemberTurn_INDEX, pastePoint).Value = row(MemberTurn_INDEX)
+            dgvMember.Item(MemberName_INDEX, pastePoint).Value = row(MemberName_INDEX)
+            dgvMember.Item(MemberColor_INDEX, pastePoint).Value = row(MemberColor_INDEX)
 
             dgvMember.Rows(pastePoint).DefaultCellStyle = row(3)
 
@@ -150,9 +150,9 @@ Partial Public Class frmOption
         dgvMember.Rows.Insert(pastePoint, CopyMember.Length)
 
         For Each row As DataGridViewRow In CopyMember
-            dgvMember.Item(0, pastePoint).Value = row.Cells(0).Value
-            dgvMember.Item(1, pastePoint).Value = row.Cells(1).Value
-            dgvMember.Item(2, pastePoint).Value = row.Cells(2).Value
+            dgvMember.Item(MemberTurn_INDEX, pastePoint).Value = row.Cells(MemberTurn_INDEX).Value
+            dgvMember.Item(MemberName_INDEX, pastePoint).Value = row.Cells(MemberName_INDEX).Value
+            dgvMember.Item(MemberColor_INDEX, pastePoint).Value = row.Cells(MemberColor_INDEX).Value
             dgvMember.Rows(pastePoint).DefaultCellStyle = row.DefaultCellStyle.Clone()
             pastePoint += 1
         Next
@@ -195,16 +195,16 @@ Partial Public Class frmOption
                 ' row.
                 member.SetData(dgvMember.Rows(selInd(index)))
 
-                dgvMember.Item(0, selInd(index)).Value = dgvMember.Item(0, selInd(index) - 1).Value
-                dgvMember.Item(1, selInd(index)).Value = dgvMember.Item(1, selInd(index) - 1).Value
-                dgvMember.Item(2, selInd(index)).Value = dgvMember.Item(2, selInd(index) - 1).Value
+                dgvMember.Item(MemberTurn_INDEX, selInd(index)).Value = dgvMember.Item(MemberTurn_INDEX, selInd(index) - 1).Value
+                dgvMember.Item(MemberName_INDEX, selInd(index)).Value = dgvMember.Item(MemberName_INDEX, selInd(index) - 1).Value
+                dgvMember.Item(MemberColor_INDEX, selInd(index)).Value = dgvMember.Item(MemberColor_INDEX, selInd(index) - 1).Value
                 dgvMember.Rows(selInd(index)).DefaultCellStyle = dgvMember.Rows(selInd(index) - 1).DefaultCellStyle
 
                 dgvMember.Rows(selInd(index)).Selected = False
 
-                dgvMember.Item(0, selInd(index) - 1).Value = member.Turn
-                dgvMember.Item(1, selInd(index) - 1).Value = member.Name
-                dgvMember.Item(2, selInd(index) - 1).Value = member.Color
+                dgvMember.Item(MemberTurn_INDEX, selInd(index) - 1).Value = member.Turn
+                dgvMember.Item(MemberName_INDEX, selInd(index) - 1).Value = member.Name
+                dgvMember.Item(MemberColor_INDEX, selInd(index) - 1).Value = member.Color
                 dgvMember.Rows(selInd(index) - 1).DefaultCellStyle = member.CellStyle
 
                 dgvMember.Rows(selInd(index) - 1).Selected = True
@@ -252,16 +252,16 @@ Partial Public Class frmOption
             If selInd(index) < dgvMember.Rows.Count - 2 - index Then
                 member.SetData(dgvMember.Rows(selInd(index)))
 
-                dgvMember.Item(0, selInd(index)).Value = dgvMember.Item(0, selInd(index) + 1).Value
-                dgvMember.Item(1, selInd(index)).Value = dgvMember.Item(1, selInd(index) + 1).Value
-                dgvMember.Item(2, selInd(index)).Value = dgvMember.Item(2, selInd(index) + 1).Value
+                dgvMember.Item(MemberTurn_INDEX, selInd(index)).Value = dgvMember.Item(MemberTurn_INDEX, selInd(index) + 1).Value
+                dgvMember.Item(MemberName_INDEX, selInd(index)).Value = dgvMember.Item(MemberName_INDEX, selInd(index) + 1).Value
+                dgvMember.Item(MemberColor_INDEX, selInd(index)).Value = dgvMember.Item(MemberColor_INDEX, selInd(index) + 1).Value
                 dgvMember.Rows(selInd(index)).DefaultCellStyle = dgvMember.Rows(selInd(index) + 1).DefaultCellStyle
 
                 dgvMember.Rows(selInd(index)).Selected = False
 
-                dgvMember.Item(0, selInd(index) + 1).Value = member.Turn
-                dgvMember.Item(1, selInd(index) + 1).Value = member.Name
-                dgvMember.Item(2, selInd(index) + 1).Value = member.Color
+                dgvMember.Item(MemberTurn_INDEX, selInd(index) + 1).Value = member.Turn
+                dgvMember.Item(MemberName_INDEX, selInd(index) + 1).Value = member.Name
+                dgvMember.Item(MemberColor_INDEX, selInd(index) + 1).Value = member.Color
                 dgvMember.Rows(selInd(index) + 1).DefaultCellStyle = member.CellStyle
 
                 dgvMember.Rows(selInd(index) + 1).Selected = True
