@@ -15,7 +15,7 @@ Public Class PlayerClass
         SelectIndex = 0
     End Sub
     ''' <summary>
-    ''' A count of 0 gives an empty Member, after which NowPayer throws.
+    ''' A count of 0 gives an empty Member, after which NowPlayer throws.
     ''' </summary>
     Public Sub New(ByVal count As Integer)
         ReDim Member(0 To count - 1)
@@ -48,7 +48,7 @@ Public Class PlayerClass
         End If
     End Sub
 
-    Public ReadOnly Property NowPayer() As MemberClass
+    Public ReadOnly Property NowPlayer() As MemberClass
         Get
             Return (Member(SelectIndex))
         End Get

@@ -80,7 +80,7 @@ Public Class frmMain
         ' A revealed picture keeps filling pnlMain when the window is resized.
         If pnlGift.Visible = True Then
             pnlGift.Size = pnlMain.Size
-            Scalling(GiftImage)
+            Scaling(GiftImage)
             pictGift.Refresh()
         End If
     End Sub
@@ -100,8 +100,8 @@ Public Class frmMain
         With AppSet
             Me.BackColor = .MainBackColor
             lblPlayer.BackColor = .MainBackColor
-            lblPlayer.ForeColor = .Players.NowPayer.Color
-            lblPlayer.Text = .Players.NowPayer.Name
+            lblPlayer.ForeColor = .Players.NowPlayer.Color
+            lblPlayer.Text = .Players.NowPlayer.Name
             ReDim btnPanels(.RowCount * .ColumnCount - 1)
         End With
 
@@ -300,7 +300,7 @@ Public Class frmMain
                             Dim f As String = GiftListMain.Item(PanelInfo(n).GiftIndex).ImageFile
                             If System.IO.File.Exists(f) Then
                                 Using i As Image = Image.FromFile(f)
-                                    .Image = New Bitmap(i, Scalling(i, New Size(.Width, .Height)))
+                                    .Image = New Bitmap(i, Scaling(i, New Size(.Width, .Height)))
                                 End Using
                             End If
                         End If
@@ -385,12 +385,12 @@ Public Class frmMain
         End If
         Dim gf As GiftList = GiftListMain
 
-        Dim PChit As Boolean
+        Dim Reshown As Boolean
         Dim idxGift As Integer
         Dim giftitem As GiftList.GiftItem  '景品項目
 
         If PanelInfo(num).Showed = False Then
-            PChit = False
+            Reshown = False
 
             If AppSet.Wait Then WaitPanel(btn)
 
@@ -455,7 +455,7 @@ Public Class frmMain
         Else
             ' This re-shows a panel opened before. It keeps the same gift, changes no counts, and
             ' plays no gift sound after the open sound.
-            PChit = True
+            Reshown = True
             idxGift = PanelInfo(num).GiftIndex
             giftitem = gf.Item(idxGift)
         End If
@@ -490,7 +490,7 @@ Public Class frmMain
                 pnlGift.Width = CInt((pnlMain.Width - btn.Width) / 10 * i + btn.Width)
                 pnlGift.Height = CInt((pnlMain.Height - btn.Height) / 10 * i + btn.Height)
 
-                Scalling(GiftImage)
+                Scaling(GiftImage)
                 Image_Paint()
                 ' This erases what earlier, smaller frames left outside the current image.
                 Image_Clear()
@@ -502,7 +502,7 @@ Public Class frmMain
             pnlGift.Width = CInt(pnlMain.Width)
             pnlGift.Height = CInt(pnlMain.Height)
 
-            Scalling(GiftImage)
+            Scaling(GiftImage)
 
             Image_Paint()
 
@@ -534,7 +534,7 @@ Public Class frmMain
         If Not (GiftImage Is Nothing) Then
             btn.BackColor = Me.BackColor
             btn.Text = ""
-            btn.Image = New Bitmap(GiftImage, Scalling(GiftImage, New Size(btn.Width, btn.Height)))
+            btn.Image = New Bitmap(GiftImage, Scaling(GiftImage, New Size(btn.Width, btn.Height)))
         Else
             btn.Text = GiftName
             FontSizeMente(btn.Text, btn.Font, btn)
@@ -545,7 +545,7 @@ Public Class frmMain
         ' The gift sound follows the open sound only on a first opening in SoundStyle 1.
         Dim cond As Boolean
         If AppSet.Sound AndAlso AppSet.SoundStyle = 1 AndAlso _
-            giftitem.Sound <> "" AndAlso PChit = False Then
+            giftitem.Sound <> "" AndAlso Reshown = False Then
             cond = True
         Else
             cond = False
@@ -653,7 +653,7 @@ Public Class frmMain
                 GiftName = ""
                 Image_Set(giftitem.ImageFile)
                 If Not (GiftImage Is Nothing) Then
-                    Scalling(GiftImage, 0.9, AppSet.WaitRandomList)
+                    Scaling(GiftImage, 0.9, AppSet.WaitRandomList)
                     Image_Paint()
 
                     System.Windows.Forms.Application.DoEvents()
@@ -700,7 +700,7 @@ Public Class frmMain
                 Image_Set(path(pathnum))
 
                 If Not (GiftImage Is Nothing) Then
-                    Scalling(GiftImage, 0.9, AppSet.WaitRandomFolder)
+                    Scaling(GiftImage, 0.9, AppSet.WaitRandomFolder)
                     Image_Paint()
 
                     System.Windows.Forms.Application.DoEvents()
@@ -863,8 +863,8 @@ Public Class frmMain
 
                 With AppSet.Players
                     .NextPlayer()
-                    lblPlayer.Text = .NowPayer.Name
-                    lblPlayer.ForeColor = .NowPayer.Color
+                    lblPlayer.Text = .NowPlayer.Name
+                    lblPlayer.ForeColor = .NowPlayer.Color
                 End With
             Else
                 '同じなら
@@ -874,7 +874,7 @@ Public Class frmMain
                     PlaySound(AppSet.RightSound, False)
                 End If
 
-                Dim srccolor As Color = AppSet.Players.NowPayer.Color
+                Dim srccolor As Color = AppSet.Players.NowPlayer.Color
                 Dim i0 As Integer = OpenButton(0).Index
                 Dim i1 As Integer = OpenButton(1).Index
 
@@ -992,7 +992,7 @@ Public Class frmMain
         Try
             If IO.File.Exists(File) Then
                 GiftImage = Image.FromFile(File)
-                Scalling(GiftImage)
+                Scaling(GiftImage)
             Else
                 GiftImage = Nothing
             End If
@@ -1001,7 +1001,7 @@ Public Class frmMain
         End Try
     End Sub
 
-    Private Sub Scalling(ByVal img As Image, Optional ByVal scale As Single = 1, Optional rand As Boolean = False)
+    Private Sub Scaling(ByVal img As Image, Optional ByVal scale As Single = 1, Optional rand As Boolean = False)
         If img Is Nothing Then Exit Sub
 
         ' The image is fitted inside pictGift, keeping its aspect ratio, by dividing by the larger
@@ -1037,7 +1037,7 @@ Public Class frmMain
     ''' baseSize unchanged. An 800x600 image in 120x95 has ratios 6.67 and 6.32, so it becomes
     ''' 120x90.
     ''' </summary>
-    Private Function Scalling(ByVal img As Image, ByVal baseSize As Size) As Size
+    Private Function Scaling(ByVal img As Image, ByVal baseSize As Size) As Size
         If img Is Nothing Then Return baseSize
 
         Dim w As Double = img.Width / baseSize.Width

@@ -46,20 +46,20 @@ Partial Public Class frmOption
     Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
 
         'ギフトリストのクラス
-        Using [of] As New OpenFileDialog
+        Using ofd As New OpenFileDialog
 
             'ギフトリスト・オープンファイルダイアログの初期設定
-            [of].Filter = "ギフトリスト(*.glf)|*.glf"
+            ofd.Filter = "ギフトリスト(*.glf)|*.glf"
 
             'ファイル取り込みダイアログを表示
-            If [of].ShowDialog = DialogResult.OK Then
+            If ofd.ShowDialog = DialogResult.OK Then
                 '一時的にリストをコピー
-                Dim InportList As New GiftList
+                Dim ImportList As New GiftList
                 ' The file is read into a new GiftList, not GiftListMain. A file that fails to load
                 ' leaves the grid as it was.
-                If InportList.ReadXml([of].FileName, InportList) = DialogResult.OK Then
+                If ImportList.ReadXml(ofd.FileName, ImportList) = DialogResult.OK Then
                     'リストを開く
-                    OpenList(InportList)
+                    OpenList(ImportList)
                 End If
             End If
 
@@ -80,13 +80,12 @@ Partial Public Class frmOption
         '返り値
         Dim Result As Boolean = True
         '検査用の数値型と文字列型の変数
-        Dim ss1 As String, i As Integer
+        Dim DefaultString2 As String, Delay As Integer
         'データグリッドビュー 行アイテムの文字列型、数値型変数、オブジェクト型
-        Dim Name, Explanation As String, PanelNumber, HitNumber As Integer, obj As Object
+        Dim Name, ImageFile As String, PanelNumber1, PanelNumber2 As Integer, obj As Object
         'パネルの総数をあらかじめ求めておく
         Dim PanelCount As Integer = CInt(numColumnCount.Value * numRowCount.Value)
-        ' Event is a reserved word in Visual Basic, hence the trailing underscore.
-        Dim Event_, Img As String
+        Dim Sound, DefaultString1 As String
 
         'データグリッドビューの内容をクラスへ格納し直し
         For Each rw As DataGridViewRow In dgvList.Rows
@@ -104,9 +103,9 @@ Partial Public Class frmOption
                 ' Column 2 is where the image picker writes the chosen file path.
                 obj = rw.Cells(IMAGEFILE_INDEX).Value
                 If Not obj Is Nothing Then
-                    Explanation = obj.ToString
+                    ImageFile = obj.ToString
                 Else
-                    Explanation = ""
+                    ImageFile = ""
                 End If
 
                 ' Only values above the panel total are rejected. For example, 5 columns by 4 rows
@@ -114,20 +113,20 @@ Partial Public Class frmOption
                 ' is stored as 0.
                 obj = rw.Cells(PANELNUMBER1_INDEX).Value
                 If Not obj Is Nothing AndAlso IsNumeric(obj.ToString) Then
-                    PanelNumber = Convert.ToInt32(obj.ToString)
+                    PanelNumber1 = Convert.ToInt32(obj.ToString)
 
                     '不適切なパネル指定か、チェックし入力内容に不備がある場合は、警告をダイアログに表示する
-                    If PanelNumber > PanelCount Then
+                    If PanelNumber1 > PanelCount Then
                         ' The loop does not stop at the first bad row. Each invalid cell shows its
                         ' own dialog and the row is still added to targetList.
-                        MessageBox.Show(Me, "名称：""" & Name & """の パネル指定：""" & PanelNumber.ToString & """ が、パネルの総数よりも大きい値になっています。" & vbNewLine & _
+                        MessageBox.Show(Me, "名称：""" & Name & """の パネル指定：""" & PanelNumber1.ToString & """ が、パネルの総数よりも大きい値になっています。" & vbNewLine & _
                                         "パネル指定を、パネル総数""" & CStr(PanelCount) & """より小さい数に指定し直してください。", _
                                         "警告 - パネル指定 不適切", _
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         '失敗を記録する。
                         Result = False
-                    ElseIf Not PanelNumber_Check(PanelNumber) Then
-                        MessageBox.Show(Me, "名称：""" & Name & """の パネル指定：""" & PanelNumber.ToString & """ が、他のアイテムと重複しています。" & vbNewLine & _
+                    ElseIf Not PanelNumber_Check(PanelNumber1) Then
+                        MessageBox.Show(Me, "名称：""" & Name & """の パネル指定：""" & PanelNumber1.ToString & """ が、他のアイテムと重複しています。" & vbNewLine & _
                                         "パネル指定を、重複しないように指定し直してください。", _
                                         "警告 - パネル指定 重複", _
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -136,23 +135,23 @@ Partial Public Class frmOption
                     End If
 
                 Else
-                    PanelNumber = 0
+                    PanelNumber1 = 0
                 End If
 
                 obj = rw.Cells(PANELNUMBER2_INDEX).Value
                 If Not obj Is Nothing AndAlso IsNumeric(obj.ToString) Then
-                    HitNumber = Convert.ToInt32(obj.ToString)
+                    PanelNumber2 = Convert.ToInt32(obj.ToString)
 
                     '不適切なパネル指定か、チェックし入力内容に不備がある場合は、警告をダイアログに表示する
-                    If HitNumber > PanelCount Then
-                        MessageBox.Show(Me, "名称：""" & Name & """の パネル指定：""" & HitNumber.ToString & """ が、パネルの総数よりも大きい値になっています。" & vbNewLine & _
+                    If PanelNumber2 > PanelCount Then
+                        MessageBox.Show(Me, "名称：""" & Name & """の パネル指定：""" & PanelNumber2.ToString & """ が、パネルの総数よりも大きい値になっています。" & vbNewLine & _
                                         "パネル指定を、パネル総数""" & CStr(PanelCount) & """より小さい数に指定し直してください。", _
                                         "警告 - パネル指定 不適切", _
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         '失敗を記録する。
                         Result = False
-                    ElseIf Not PanelNumber_Check(HitNumber) Then
-                        MessageBox.Show(Me, "名称：""" & Name & """の パネル指定：""" & HitNumber.ToString & """ が、他のアイテムと重複しています。" & vbNewLine & _
+                    ElseIf Not PanelNumber_Check(PanelNumber2) Then
+                        MessageBox.Show(Me, "名称：""" & Name & """の パネル指定：""" & PanelNumber2.ToString & """ が、他のアイテムと重複しています。" & vbNewLine & _
                                         "パネル指定を、重複しないように指定し直してください。", _
                                         "警告 - パネル指定 重複", _
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -161,42 +160,42 @@ Partial Public Class frmOption
                     End If
 
                 Else
-                    HitNumber = 0
+                    PanelNumber2 = 0
                 End If
 
                 ' An empty or non-numeric column 6 is stored as 0.
                 obj = rw.Cells(DELAY_INDEX).Value
                 If Not obj Is Nothing AndAlso IsNumeric(obj.ToString) Then
-                    i = Convert.ToInt32(obj.ToString)
+                    Delay = Convert.ToInt32(obj.ToString)
                 Else
-                    i = 0
+                    Delay = 0
                 End If
 
                 obj = rw.Cells(SOUND_INDEX).Value
                 If Not obj Is Nothing Then
-                    Event_ = obj.ToString
-                    ' The combo's "なし" entry means no event and is stored as an empty string.
-                    If Event_ = "なし" Then Event_ = ""
+                    Sound = obj.ToString
+                    ' The combo's "なし" entry means no sound and is stored as an empty string.
+                    If Sound = "なし" Then Sound = ""
                 Else
-                    Event_ = ""
+                    Sound = ""
                 End If
 
                 obj = rw.Cells(DEFAULTSTR1_INDEX).Value
                 If Not obj Is Nothing Then
-                    Img = obj.ToString
+                    DefaultString1 = obj.ToString
                 Else
-                    Img = ""
+                    DefaultString1 = ""
                 End If
 
                 obj = rw.Cells(DEFAULTSTR2_INDEX).Value
                 If Not obj Is Nothing Then
-                    ss1 = obj.ToString
+                    DefaultString2 = obj.ToString
                 Else
-                    ss1 = ""
+                    DefaultString2 = ""
                 End If
 
                 '値として格納する
-                targetList.AddItem(Name, Explanation, PanelNumber, HitNumber, i, Event_, Img, ss1)
+                targetList.AddItem(Name, ImageFile, PanelNumber1, PanelNumber2, Delay, Sound, DefaultString1, DefaultString2)
 
             End If
         Next
@@ -454,9 +453,9 @@ Partial Public Class frmOption
         If e.ColumnIndex = IMAGE_INDEX Then
             ' The preview in column 1 is not stored. It is taken from the path in column 2 on
             ' each formatting pass, and a missing file shows the column's NullValue.
-            Dim dgvbtn As DataGridViewCell = dgv(IMAGEFILE_INDEX, e.RowIndex)
-            If Not dgvbtn.Value Is Nothing Then
-                Dim ps As String = dgvbtn.Value.ToString
+            Dim imageFileCell As DataGridViewCell = dgv(IMAGEFILE_INDEX, e.RowIndex)
+            If Not imageFileCell.Value Is Nothing Then
+                Dim ps As String = imageFileCell.Value.ToString
                 If IO.File.Exists(ps) Then
                     If Not PreviewImages.ContainsKey(ps) Then
                         Using img As New System.Drawing.Bitmap(ps)
@@ -557,12 +556,12 @@ Partial Public Class frmOption
         ReDim Me.CopyGift(count)
 
         'まず全ての行インデックスを取得する
-        Dim selectedIndexClm(count) As Integer
+        Dim selectedRowIndex(count) As Integer
         Dim i As Integer = 0
         '新規入力行の場合は、配列のサイズを縮小する必要あり
         For Each rw As DataGridViewRow In dgvList.SelectedRows
             If Not rw.IsNewRow Then
-                selectedIndexClm(i) = rw.Index
+                selectedRowIndex(i) = rw.Index
                 i += 1
             Else
                 ' The new-row placeholder cannot be copied, so both arrays shrink by one. If it
@@ -570,18 +569,18 @@ Partial Public Class frmOption
                 ' than Nothing.
                 count -= 1
                 ReDim Me.CopyGift(count)
-                ReDim Preserve selectedIndexClm(count)
+                ReDim Preserve selectedRowIndex(count)
             End If
         Next
 
         'Sort ... 多分なくてもいい
-        Array.Sort(selectedIndexClm)
+        Array.Sort(selectedRowIndex)
 
         'データのコピー
         For i = 0 To count
-            ' selectedIndexClm was sorted ascending, so CopyGift keeps the rows in grid order
+            ' selectedRowIndex was sorted ascending, so CopyGift keeps the rows in grid order
             ' whatever order they were selected in.
-            CopyGift(i) = dgvList.Rows(selectedIndexClm(i))
+            CopyGift(i) = dgvList.Rows(selectedRowIndex(i))
         Next
 
     End Sub
@@ -598,32 +597,32 @@ Partial Public Class frmOption
         ReDim Me.CopyGift(count)
 
         'まず全ての行インデックスを取得する
-        Dim selectedIndexClm(count) As Integer
+        Dim selectedRowIndex(count) As Integer
         Dim i As Integer = 0
         '新規入力行の場合は、配列のサイズを縮小する必要あり
         For Each rw As DataGridViewRow In dgvList.SelectedRows
             If Not rw.IsNewRow Then
-                selectedIndexClm(i) = rw.Index
+                selectedRowIndex(i) = rw.Index
                 i += 1
             Else
                 count -= 1
                 ReDim Me.CopyGift(count)
-                ReDim Preserve selectedIndexClm(count)
+                ReDim Preserve selectedRowIndex(count)
             End If
         Next
 
         'Sort ... 多分なくてもいい
-        Array.Sort(selectedIndexClm)
+        Array.Sort(selectedRowIndex)
 
         'データのコピー
         For i = 0 To count
             ' Ascending order here keeps the cut rows in grid order for a later paste.
-            CopyGift(i) = dgvList.Rows(selectedIndexClm(i))
+            CopyGift(i) = dgvList.Rows(selectedRowIndex(i))
         Next
         ' Rows are removed from the highest index down so that removing one does not shift the
         ' indices still to be removed.
         For i = count To 0 Step -1
-            dgvList.Rows.Remove(dgvList.Rows(selectedIndexClm(i)))
+            dgvList.Rows.Remove(dgvList.Rows(selectedRowIndex(i)))
         Next
 
     End Sub
@@ -782,15 +781,15 @@ Partial Public Class frmOption
 
         ' Editing is disabled while the current row is the new row. Paste needs CopyGift not to be
         ' Nothing, so an empty CopyGift still enables it.
-        Dim sb As Boolean = ((dgvList.SelectedRows.Count > 0) AndAlso (Not dgvList.CurrentRow.IsNewRow))
+        Dim flg As Boolean = ((dgvList.SelectedRows.Count > 0) AndAlso (Not dgvList.CurrentRow.IsNewRow))
 
-        cmnuListAdd.Enabled = sb
-        cmnuListDelete.Enabled = sb
-        cmnuListCopy.Enabled = sb
-        cmnuListCut.Enabled = sb
-        sb = (sb And (Not Me.CopyGift Is Nothing))
-        cmnuListPaste.Enabled = sb
-        cmnuListCopyInsert.Enabled = sb
+        cmnuListAdd.Enabled = flg
+        cmnuListDelete.Enabled = flg
+        cmnuListCopy.Enabled = flg
+        cmnuListCut.Enabled = flg
+        flg = (flg And (Not Me.CopyGift Is Nothing))
+        cmnuListPaste.Enabled = flg
+        cmnuListCopyInsert.Enabled = flg
 
     End Sub
 

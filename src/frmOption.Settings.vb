@@ -324,7 +324,7 @@ Partial Public Class frmOption
     ''' <summary>
     ''' Colours whichever of the two panel buttons was clicked.
     ''' </summary>
-    Private Sub btnBackColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPanelColor.Click, btnPanelMouseHoverColor.Click
+    Private Sub btnPanelColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPanelColor.Click, btnPanelMouseHoverColor.Click
 
         Dim btn As Button = DirectCast(sender, Button)
         Using cDialog As New ColorDialog()

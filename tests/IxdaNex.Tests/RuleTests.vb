@@ -10,7 +10,7 @@ Public Class RuleTests
         players.SetItemIndex(1)
         players.NextPlayer()
         players.NextPlayer()
-        Assert.Equal("A", players.NowPayer.Name)
+        Assert.Equal("A", players.NowPlayer.Name)
         Assert.Equal({"A", "B"}, players.GetWinner())
         players.SetItemIndex(2)
         Assert.Equal({"A"}, players.GetWinner())
