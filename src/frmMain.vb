@@ -499,8 +499,8 @@ Public Class frmMain
         Else
             pnlGift.Top = 0
             pnlGift.Left = 0
-            pnlGift.Width = CInt(pnlMain.Width)
-            pnlGift.Height = CInt(pnlMain.Height)
+            pnlGift.Width = pnlMain.Width
+            pnlGift.Height = pnlMain.Height
 
             Scaling(GiftImage)
 
@@ -543,14 +543,8 @@ Public Class frmMain
         PanelInfo(num).Showing = True
 
         ' The gift sound follows the open sound only on a first opening in SoundStyle 1.
-        Dim cond As Boolean
         If AppSet.Sound AndAlso AppSet.SoundStyle = 1 AndAlso _
             giftitem.Sound <> "" AndAlso Reshown = False Then
-            cond = True
-        Else
-            cond = False
-        End If
-        If cond Then
             'オープン音の後に景品の音を鳴らす
             'ただし開いているパネルを再表示する時には音無し
             System.Windows.Forms.Application.DoEvents()
@@ -634,8 +628,8 @@ Public Class frmMain
         Else
             pnlGift.Top = 0
             pnlGift.Left = 0
-            pnlGift.Width = CInt(pnlMain.Width)
-            pnlGift.Height = CInt(pnlMain.Height)
+            pnlGift.Width = pnlMain.Width
+            pnlGift.Height = pnlMain.Height
 
             pnlGift.Visible = True
         End If
@@ -1044,15 +1038,11 @@ Public Class frmMain
         Dim h As Double = img.Height / baseSize.Height
 
         If w < h Then
-            Dim sz As New Size(CInt(img.Width / h), _
-                               CInt(img.Height / h))
-
-            Return sz
+            Return New Size(CInt(img.Width / h), _
+                            CInt(img.Height / h))
         Else
-            Dim sz As New Size(CInt(img.Width / w), _
-                               CInt(img.Height / w))
-
-            Return sz
+            Return New Size(CInt(img.Width / w), _
+                            CInt(img.Height / w))
         End If
     End Function
 

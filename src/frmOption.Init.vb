@@ -99,13 +99,11 @@ Partial Public Class frmOption
         soundColumn.DefaultCellStyle = soundStyle
         soundColumn.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
         soundColumn.HeaderText = "再生音"
-        soundColumn.Name = "clmSound"
         soundColumn.ToolTipText = "パネルを展開した時の再生音を個別で設定します"
 
         numLineLength.Value = settings.OneLineLength
 
         SetMember(settings.Players)
-        settings = Nothing
         Cursor = Cursors.WaitCursor
         Application.DoEvents()
 
@@ -173,7 +171,6 @@ Partial Public Class frmOption
     End Function
     Private Sub OpenList(giftList As GiftList)
         dgvList.Rows.Clear()
-        Dim buf As Integer = 0
         prgBar.Maximum = giftList.GiftCount
         prgBar.Value = 0
         prgBar.Visible = True
@@ -189,16 +186,14 @@ Partial Public Class frmOption
             ' A sound that is not in the column's list, or cannot be set, falls back to なし.
             Try
                 If giftItem.Sound <> "" AndAlso CType(dgvList.Columns(SOUND_INDEX), DataGridViewComboBoxColumn).Items.Contains(giftItem.Sound) Then
-                    dgvList.Rows(buf).Cells(SOUND_INDEX).Value = giftItem.Sound
+                    dgvList.Rows(i).Cells(SOUND_INDEX).Value = giftItem.Sound
                 Else
-                    dgvList.Rows(buf).Cells(SOUND_INDEX).Value = "なし"
+                    dgvList.Rows(i).Cells(SOUND_INDEX).Value = "なし"
                 End If
             Catch ex As Exception
-                dgvList.Rows(buf).Cells(SOUND_INDEX).Value = "なし"
+                dgvList.Rows(i).Cells(SOUND_INDEX).Value = "なし"
             End Try
 
-            giftItem = Nothing
-            buf = buf + 1
             prgBar.Value = i
         Next
         prgBar.Visible = False
@@ -245,10 +240,10 @@ Partial Public Class frmOption
                         ' loop always ends because the total was capped at the product of the
                         ' maximums. For example, 4x4 with 20 items becomes 5x5 = 25.
                         Do
-                            If CDec(X) < numColumnCount.Maximum Then
+                            If X < numColumnCount.Maximum Then
                                 X = X + 1
                             End If
-                            If CDec(Y) < numRowCount.Maximum Then
+                            If Y < numRowCount.Maximum Then
                                 Y = Y + 1
                             End If
 
@@ -269,10 +264,10 @@ Partial Public Class frmOption
                         Dim Y As Integer = CInt(numRowCount.Value)
 
                         Do
-                            If CDec(X) > numColumnCount.Minimum Then
+                            If X > numColumnCount.Minimum Then
                                 X = X - 1
                             End If
-                            If CDec(Y) > numRowCount.Minimum Then
+                            If Y > numRowCount.Minimum Then
                                 Y = Y - 1
                             End If
                         Loop While X * Y > listCount
