@@ -559,10 +559,10 @@ Public Class frmMain
         '回転まち時間中絵柄変更
         Dim cnt As Integer
         Dim cntTime As Integer = 0
-        Dim soundRoop As Boolean
+        Dim soundLoop As Boolean
 
         If AppSet.Sound AndAlso IO.File.Exists(AppSet.WaitSound) Then
-            soundRoop = True
+            soundLoop = True
 
             '音楽ファイル長さ調査
             Dim waitsnd As String = AppSet.WaitSound
@@ -595,12 +595,12 @@ Public Class frmMain
                 "再生音設定エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                 cntTime = Environment.TickCount + AppSet.WaitTime
-                soundRoop = False
+                soundLoop = False
             End If
 
         Else
             cntTime = Environment.TickCount + AppSet.WaitTime
-            soundRoop = False
+            soundLoop = False
         End If
 
         Dim g As Graphics = pictGift.CreateGraphics
@@ -657,7 +657,7 @@ Public Class frmMain
                 ' The loop ends only after the deadline has passed and playerStatus is 0. Until
                 ' the deadline, PlaySound is called again on each frame while playerStatus is 0.
                 If playerStatus = 0 AndAlso Environment.TickCount <= cntTime Then
-                    If soundRoop Then
+                    If soundLoop Then
                         PlaySound(AppSet.WaitSound, True)
                     End If
                 End If
@@ -702,7 +702,7 @@ Public Class frmMain
                 End If
 
                 If playerStatus = 0 AndAlso Environment.TickCount <= cntTime Then
-                    If soundRoop Then
+                    If soundLoop Then
                         PlaySound(AppSet.WaitSound, True)
                     End If
                 End If
@@ -722,7 +722,7 @@ Public Class frmMain
                 System.Windows.Forms.Application.DoEvents()
                 Threading.Thread.Sleep(100)
 
-                If soundRoop Then
+                If soundLoop Then
                     If playerStatus = 0 AndAlso Environment.TickCount <= cntTime Then
                         PlaySound(AppSet.WaitSound, True)
                     End If
